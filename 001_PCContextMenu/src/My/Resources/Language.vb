@@ -63,6 +63,33 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  Looks up a localized string similar to \PDFComposerChild.exe.
+        '''</summary>
+        Friend Shared ReadOnly Property Child() As String
+            Get
+                Return ResourceManager.GetString("Child", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Commands.
+        '''</summary>
+        Friend Shared ReadOnly Property Commands() As String
+            Get
+                Return ResourceManager.GetString("Commands", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to PDFComposer.
+        '''</summary>
+        Friend Shared ReadOnly Property ContextMenu_Header() As String
+            Get
+                Return ResourceManager.GetString("ContextMenu_Header", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Looks up a localized string similar to Convert File.
         '''</summary>
         Friend Shared ReadOnly Property Convert_File() As String
@@ -167,6 +194,15 @@ Namespace My.Resources
         End Property
         
         '''<summary>
+        '''  Looks up a localized string similar to \PDFComposer.exe.
+        '''</summary>
+        Friend Shared ReadOnly Property Main() As String
+            Get
+                Return ResourceManager.GetString("Main", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
         '''  Looks up a localized string similar to Merge into PDF File.
         '''</summary>
         Friend Shared ReadOnly Property Merge_into_PDF_File() As String
@@ -237,6 +273,15 @@ Namespace My.Resources
         Friend Shared ReadOnly Property Rearrange_Pages() As String
             Get
                 Return ResourceManager.GetString("Rearrange_Pages", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Settings.
+        '''</summary>
+        Friend Shared ReadOnly Property Settings() As String
+            Get
+                Return ResourceManager.GetString("Settings", resourceCulture)
             End Get
         End Property
         

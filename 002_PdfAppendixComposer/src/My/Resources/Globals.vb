@@ -1,0 +1,101 @@
+Namespace My.Resources
+    
+    '''<summary>
+    '''  A strongly-typed resource class, for looking up localized strings, etc.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Friend Class Globals
+        
+        Private Shared resourceMan As Global.System.Resources.ResourceManager
+        
+        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
+        
+        <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")>  _
+        Friend Sub New()
+            MyBase.New
+        End Sub
+        
+        '''<summary>
+        '''  Returns the cached ResourceManager instance used by this class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("PdfAppendixComposer.My.Resources.Globals", GetType(Globals).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Overrides the current thread's CurrentUICulture property for all
+        '''  resource lookups using this strongly typed resource class.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Composed.
+        '''</summary>
+        Friend Shared ReadOnly Property Appendix_Composed() As String
+            Get
+                Return ResourceManager.GetString("Appendix_Composed", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Converted.
+        '''</summary>
+        Friend Shared ReadOnly Property Appendix_Converted() As String
+            Get
+                Return ResourceManager.GetString("Appendix_Converted", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Extract.
+        '''</summary>
+        Friend Shared ReadOnly Property Appendix_Extract() As String
+            Get
+                Return ResourceManager.GetString("Appendix_Extract", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Merged.
+        '''</summary>
+        Friend Shared ReadOnly Property Appendix_Merged() As String
+            Get
+                Return ResourceManager.GetString("Appendix_Merged", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Rearranged.
+        '''</summary>
+        Friend Shared ReadOnly Property Appendix_Rearranged() As String
+            Get
+                Return ResourceManager.GetString("Appendix_Rearranged", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Split.
+        '''</summary>
+        Friend Shared ReadOnly Property Appendix_Split() As String
+            Get
+                Return ResourceManager.GetString("Appendix_Split", resourceCulture)
+            End Get
+        End Property
+    End Class
+End Namespace
