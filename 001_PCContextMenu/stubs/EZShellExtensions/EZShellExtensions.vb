@@ -21,15 +21,15 @@ Namespace LogicNP.EZShellExtensions
     Public Class ShellMenuItem
         Public Property Caption As String
         Public Property Verb As String
-        Public Property HelpText As String
+        Friend Property HelpText As String
         Public Property Separator As Boolean
         Public Property HasSubMenu As Boolean
         Public Property DefaultItem As Boolean
-        Public ReadOnly Property Bitmap As Bitmap
+        Friend Bitmap As Bitmap
         Public ReadOnly Property SubMenu As New ShellMenu
 
         Public Sub SetBitmap(image As Bitmap)
-            _Bitmap = image
+            Bitmap = image
         End Sub
     End Class
 
@@ -55,7 +55,7 @@ Namespace LogicNP.EZShellExtensions
         End Function
 
         ''' <summary>The first item with this verb, looked for in submenus too; Nothing if none.</summary>
-        Public Function FindItem(verb As String) As ShellMenuItem
+        Friend Function FindItem(verb As String) As ShellMenuItem
             For Each item As ShellMenuItem In Items
                 If Not item.Separator AndAlso item.Verb = verb Then Return item
                 If item.HasSubMenu Then
