@@ -91,12 +91,14 @@ Public Class ContextMenuTests
         ' each pair of backslashes as one, so the companion receives two.
         Dim a As String = Target("a.pdf") & "\\", b As String = Target("b.pdf") & "\\", d As String = Target("d.docx") & "\\"
         Assert.Equal(
-            {">>EDITORDESIG", "FileSPLITTER", "ExtractPages", "RearrangePages", "DocCrypt", "UnDocCrypt", "ConvertFileToPDF", "ConvertTiffToOCRPDF"}.Select(Function(keyword) "PCContextMenuLink.exe " & keyword & a),
-            Run({"Verb1", "Verb2", "Verb3", "Verb4", "Verb5", "Verb6", "Verb8", "Verb9"}, Target("a.pdf")))
+            {">>EDITORDESIG", "FileSPLITTER", "ExtractPages", "RearrangePages", "DocCrypt", "UnDocCrypt", "ConvertTiffToOCRPDF"}.Select(Function(keyword) "PCContextMenuLink.exe " & keyword & a),
+            Run({"Verb1", "Verb2", "Verb3", "Verb4", "Verb5", "Verb6", "Verb9"}, Target("a.pdf")))
+        Dim formats As String() = {"ConvertPDFToJPG", "ConvertPDFToGIF", "ConvertPDFToBMP", "ConvertPDFToPNG"}
+        Assert.Equal(formats.Select(Function(keyword) "PCContextMenuLink.exe " & keyword & a), Run(formats, Target("a.pdf")))
         Assert.Equal({"PCContextMenuLink.exe MERGEPDFFILES" & a & b}, Run({"Verb10"}, Target("a.pdf"), Target("b.pdf")))
         Assert.Equal(
-            {"FILE2OCRPDF", "MERGE2PDF", "MERGE2OCRPDF"}.Select(Function(keyword) "PCContextMenuLink.exe " & keyword & d & a),
-            Run({"Verb12", "Verb13", "Verb14"}, Target("d.docx"), Target("a.pdf")))
+            {"ConvertFileToPDF", "FILE2OCRPDF", "MERGE2PDF", "MERGE2OCRPDF"}.Select(Function(keyword) "PCContextMenuLink.exe " & keyword & d & a),
+            Run({"Verb8", "Verb12", "Verb13", "Verb14"}, Target("d.docx"), Target("a.pdf")))
     End Sub
 
     <Fact>

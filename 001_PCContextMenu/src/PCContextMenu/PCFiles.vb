@@ -280,10 +280,10 @@ Public Class PCFiles
 
                 ' The four format items take fixed positions 0 to 3 in their own submenu,
                 ' independent of counter.
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_JPG, "Verb8", My.Resources.Language.Convert_to_JPG, 0)
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_GIF, "Verb8", My.Resources.Language.Convert_to_GIF, 1)
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_BMP, "Verb8", My.Resources.Language.Convert_to_BMP, 2)
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_PNG, "Verb8", My.Resources.Language.Convert_to_PNG, 3)
+                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_JPG, "ConvertPDFToJPG", My.Resources.Language.Convert_to_JPG, 0)
+                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_GIF, "ConvertPDFToGIF", My.Resources.Language.Convert_to_GIF, 1)
+                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_BMP, "ConvertPDFToBMP", My.Resources.Language.Convert_to_BMP, 2)
+                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_PNG, "ConvertPDFToPNG", My.Resources.Language.Convert_to_PNG, 3)
             Case PCFileExtensions.TIFF
                 newItem = tempShellitem.SubMenu.InsertItem(My.Resources.Language.OpenWithPDFComposer, "Verb1", My.Resources.Language.OpenWithPDFComposer, counter)
                 counter = counter + 1
@@ -405,6 +405,11 @@ Public Class PCFiles
             Case "Verb14"
                 Dim strFilename As String = Helper.GetInstallPath() & "\PCContextMenuLink.exe"
                 System.Diagnostics.Process.Start(strFilename, "MERGE2OCRPDF" & result)
+                Return True
+            Case "ConvertPDFToJPG", "ConvertPDFToGIF", "ConvertPDFToBMP", "ConvertPDFToPNG"
+                Dim strFilename As String = Helper.GetInstallPath() & "\PCContextMenuLink.exe"
+                ' The verb is the keyword, so the chosen image format reaches the companion program.
+                System.Diagnostics.Process.Start(strFilename, e.MenuItem.Verb & result)
                 Return True
 
 
