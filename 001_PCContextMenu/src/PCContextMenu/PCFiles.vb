@@ -43,166 +43,166 @@ Public Class PCFiles
             ' Only the first selected file decides the menu. Other selected files are passed to
             ' the command whatever their extension. LCase makes the comparison case-insensitive,
             ' so .PDF and .pdf match alike.
-            Dim tret As String = LCase(Path.GetExtension(TargetFiles(0)))
+            Dim extension As String = LCase(Path.GetExtension(TargetFiles(0)))
 
             ' Both .tiff and .tif select the TIFF menu.
-            If tret = ".tiff" Then
+            If extension = ".tiff" Then
                 myExtension = PCFileExtensions.TIFF
                 Return True
             End If
-            If tret = ".tif" Then
+            If extension = ".tif" Then
                 myExtension = PCFileExtensions.TIFF
                 Return True
             End If
-            If tret = ".pdf" Then
+            If extension = ".pdf" Then
                 myExtension = PCFileExtensions.PDF
                 Return True
             End If
-            If tret = ".afm" Then
+            If extension = ".afm" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".txt" Then
+            If extension = ".txt" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".bmp" Then
+            If extension = ".bmp" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".dib" Then
+            If extension = ".dib" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".raw" Then
+            If extension = ".raw" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".jpg" Then
+            If extension = ".jpg" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".jpeg" Then
+            If extension = ".jpeg" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".jpe" Then
+            If extension = ".jpe" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".jfif" Then
+            If extension = ".jfif" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".gif" Then
+            If extension = ".gif" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".tga" Then
+            If extension = ".tga" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".emf" Then
+            If extension = ".emf" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".psd" Then
+            If extension = ".psd" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".idml" Then
+            If extension = ".idml" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".sxi" Then
+            If extension = ".sxi" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".pages" Then
+            If extension = ".pages" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".adoc" Then
+            If extension = ".adoc" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".asciidoc" Then
+            If extension = ".asciidoc" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".csv" Then
+            If extension = ".csv" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".doc" Then
+            If extension = ".doc" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".docx" Then
+            If extension = ".docx" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".docbook" Then
+            If extension = ".docbook" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".dif" Then
+            If extension = ".dif" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".dbf" Then
+            If extension = ".dbf" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".epub" Then
+            If extension = ".epub" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".htm" Then
+            If extension = ".htm" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".html" Then
+            If extension = ".html" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".wk1" Then
+            If extension = ".wk1" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".wk3" Then
+            If extension = ".wk3" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".wk4" Then
+            If extension = ".wk4" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".123" Then
+            If extension = ".123" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".xml" Then
+            If extension = ".xml" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".xlsx" Then
+            If extension = ".xlsx" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".xls" Then
+            If extension = ".xls" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".xlt" Then
+            If extension = ".xlt" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".dtd" Then
+            If extension = ".dtd" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
-            If tret = ".dot" Then
+            If extension = ".dot" Then
                 myExtension = PCFileExtensions.OtherSupported
                 Return True
             End If
