@@ -20,16 +20,15 @@ Public Class PCFiles
     Protected myExtension As PCFileExtensions
     Protected Function CheckPageCount(ByVal FileName As String) As Boolean
         Dim PageCount As Integer = 0
-        Dim tstr As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
-        Dim result As StreamReader = New StreamReader(tstr)
-        Dim s As String = result.ReadToEnd()
-        Dim tRE As Regex = New Regex("(?<!\\)>>\s{0,}obj")
-        Dim tMatchColl As MatchCollection = tRE.Matches(s)
-        PageCount = tMatchColl.Count
-        result.Close()
-        result.Dispose()
-        tstr.Close()
-        tstr.Dispose()
+        Dim stream As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+        Dim reader As StreamReader = New StreamReader(stream)
+        Dim content As String = reader.ReadToEnd()
+        Dim pagePattern As Regex = New Regex("(?<!\\)>>\s{0,}obj")
+        PageCount = pagePattern.Matches(content).Count
+        reader.Close()
+        reader.Dispose()
+        stream.Close()
+        stream.Dispose()
         If PageCount > 1 Then
             Return True
         Else
