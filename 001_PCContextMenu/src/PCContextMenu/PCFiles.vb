@@ -272,17 +272,16 @@ Public Class PCFiles
                     newItem.Separator = True
                     counter = counter + 1
                 End If
-                Dim SelRatio As ShellMenuItem
-                SelRatio = tempShellitem.SubMenu.InsertItem(My.Resources.Language.Convert_File, "Verb9", My.Resources.Language.Convert_File, counter)
-                SelRatio.HasSubMenu = True
-                Dim newItem10 As ShellMenuItem
+                Dim convertItem As ShellMenuItem
+                convertItem = tempShellitem.SubMenu.InsertItem(My.Resources.Language.Convert_File, "Verb9", My.Resources.Language.Convert_File, counter)
+                convertItem.HasSubMenu = True
 
                 ' The four format items take fixed positions 0 to 3 in their own submenu,
                 ' independent of counter.
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_JPG, "ConvertPDFToJPG", My.Resources.Language.Convert_to_JPG, 0)
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_GIF, "ConvertPDFToGIF", My.Resources.Language.Convert_to_GIF, 1)
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_BMP, "ConvertPDFToBMP", My.Resources.Language.Convert_to_BMP, 2)
-                newItem10 = SelRatio.SubMenu.InsertItem(My.Resources.Language.Convert_to_PNG, "ConvertPDFToPNG", My.Resources.Language.Convert_to_PNG, 3)
+                newItem = convertItem.SubMenu.InsertItem(My.Resources.Language.Convert_to_JPG, "ConvertPDFToJPG", My.Resources.Language.Convert_to_JPG, 0)
+                newItem = convertItem.SubMenu.InsertItem(My.Resources.Language.Convert_to_GIF, "ConvertPDFToGIF", My.Resources.Language.Convert_to_GIF, 1)
+                newItem = convertItem.SubMenu.InsertItem(My.Resources.Language.Convert_to_BMP, "ConvertPDFToBMP", My.Resources.Language.Convert_to_BMP, 2)
+                newItem = convertItem.SubMenu.InsertItem(My.Resources.Language.Convert_to_PNG, "ConvertPDFToPNG", My.Resources.Language.Convert_to_PNG, 3)
             Case PCFileExtensions.TIFF
                 newItem = tempShellitem.SubMenu.InsertItem(My.Resources.Language.OpenWithPDFComposer, "Verb1", My.Resources.Language.OpenWithPDFComposer, counter)
                 counter = counter + 1
