@@ -36,7 +36,7 @@ Friend NotInheritable Class ComposerSettings
 
 
     Friend Shared Function GetDataFolderPath() As String
-        Return My.Application.Info.DirectoryPath.ToString & "\"
+        Return My.Application.Info.DirectoryPath & "\"
     End Function
 
 

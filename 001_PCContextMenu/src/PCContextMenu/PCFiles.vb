@@ -329,7 +329,7 @@ Public Class PCFiles
         ' ends with four backslashes, so C:\a.pdf becomes C:\\a.pdf\\\\. The companion program
         ' must split and unescape by this same rule.
         For Each ftarget As String In TargetFiles
-            result = result & Replace(ftarget.ToString, "\", "\\") & "\\\\"
+            result = result & Replace(ftarget, "\", "\\") & "\\\\"
         Next
 
         ' Every verb starts the same executable and differs only in the keyword placed before the

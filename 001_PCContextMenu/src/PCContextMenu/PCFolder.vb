@@ -43,7 +43,7 @@ Namespace PCContextMenu
             For Each s As String In TargetFiles
                 ' Each backslash is doubled and each path ends with a semicolon, giving
                 ' "verb;path;". For example, C:\Docs becomes "split;C:\\Docs;".
-                output = output & Replace(s.ToString, "\", "\\") & ";"
+                output = output & Replace(s, "\", "\\") & ";"
             Next
             ' Verbs must match the strings given to InsertItem. Any other verb falls through and
             ' returns False.
