@@ -23,7 +23,7 @@ Module Program
         Console.WriteLine("Rendering DPI:       " & ComposerSettings.GetPdfRenderingDpi())
         Console.WriteLine("Page labels:         " & String.Join(", ", ComposerSettings.GetPageNumberLabels()))
         Console.WriteLine("Section labels:      " & String.Join(", ", ComposerSettings.GetSectionNumberLabels()))
-        Console.WriteLine("Temp folder:         " & ComposerSettings.LookupTextA())
+        Console.WriteLine("Temp folder:         " & ComposerSettings.GetTempFolderPath())
         Console.WriteLine("Data folder:         " & ComposerSettings.GetDataFolderPath())
         Console.WriteLine("Shared data folder:  " & ComposerSettings.GetSharedDataFolder())
         Console.WriteLine("Licensed:            " & ComposerSettings.HasLicense())

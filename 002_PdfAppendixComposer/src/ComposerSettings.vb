@@ -7,7 +7,7 @@ Friend NotInheritable Class ComposerSettings
     Private Shared pageNumberLabels As String()
     Private Shared sectionNumberLabels As String()
 
-    Friend Shared Function LookupTextA() As String
+    Friend Shared Function GetTempFolderPath() As String
         ' No trailing separator here, unlike GetDataFolderPath.
         Return PDFComposer.Utils.AppPath & "\temp"
     End Function
