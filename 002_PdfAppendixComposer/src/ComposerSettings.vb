@@ -119,8 +119,7 @@ Friend NotInheritable Class ComposerSettings
         ' Labels default to "1", "2", "3" on first read. The stored array itself is returned, so
         ' changes made by a caller persist.
         If pageNumberLabels Is Nothing Then
-            Dim strings = {CStr(1), CStr(2), CStr(3)}
-            pageNumberLabels = strings
+            pageNumberLabels = {"1", "2", "3"}
         End If
         Return pageNumberLabels
     End Function
@@ -132,8 +131,7 @@ Friend NotInheritable Class ComposerSettings
 
     Friend Shared Function GetSectionNumberLabels() As String()
         If sectionNumberLabels Is Nothing Then
-            Dim strings = {CStr(1), CStr(2), CStr(3)}
-            sectionNumberLabels = strings
+            sectionNumberLabels = {"1", "2", "3"}
         End If
         Return sectionNumberLabels
     End Function
