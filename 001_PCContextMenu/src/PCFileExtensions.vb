@@ -1,9 +1,3 @@
-#Region "Imports"
-
-
-
-#End Region
-
 ''' <summary>
 ''' Each file is sorted into exactly one of these three kinds.
 ''' </summary>
